@@ -1,3 +1,36 @@
+''' <summary>
+''' The loaded monitors and the one Settings instance they share.
+''' </summary>
+Public Class Monitoring
+   Implements IDisposable
+
+   Public Property Monitors As IList(Of IMonitor)
+   Public Property Settings As Settings
+
+   Public Sub New(ByVal pMonitors As IList(Of IMonitor), ByVal pSettings As Settings)
+      Monitors = pMonitors
+      Settings = pSettings
+   End Sub
+
+   ''' <summary>
+   ''' The monitor stops watching and leaves the list.
+   ''' </summary>
+   Public Sub Remove(ByVal pMonitor As IMonitor)
+      pMonitor.Dispose()
+      Monitors.Remove(pMonitor)
+   End Sub
+
+   ''' <summary>
+   ''' Every monitor stops watching.
+   ''' </summary>
+   Public Sub Dispose() Implements IDisposable.Dispose
+      For Each vMonitor As IMonitor In Monitors
+         vMonitor.Dispose()
+      Next
+   End Sub
+
+End Class
+
 Public Interface IMonitoringRepository
 
    Function GetAll() As Monitoring

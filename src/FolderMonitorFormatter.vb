@@ -1,0 +1,5 @@
+''' <summary>
+''' Created by frmMain.SyncMonitors; the list shows each monitor's own information.
+''' </summary>
+Public Class FolderMonitorFormatter
+End Class

@@ -1,0 +1,9 @@
+Namespace Log
+
+   ''' <summary>
+   ''' A structured log entry; InfoLogger writes its text.
+   ''' </summary>
+   Public Class LogInfo
+   End Class
+
+End Namespace
