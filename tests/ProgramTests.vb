@@ -19,6 +19,18 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
+    Public Sub Start_WithUnreadableSettings_ShowsTheErrorAndRunsOnDefaults()
+        For Each vCase As String() In {({"<FolderMonitor>", "OpenXMLFile"}), ({TestApp.Xml("Created=""yes"" Changed=""False""", "/x"), "GetAll"})}
+            Dim vMessage = Threading.Tasks.Task.Run(Function() TestApp.CloseMessageBox())
+            Using vApp As New TestApp(vCase(0))
+                Assert.StartsWith("ElraVan.FolderMonitor.MonitoringXMLRepository." & vCase(1) & ":", vMessage.Result)
+                Assert.Empty(vApp.Rows())
+                Assert.Equal(vCase(1) = "OpenXMLFile", vApp.Monitoring().Settings.Changed)
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub Options_OkStoresAndSaves_CancelKeeps_BadTimeOutKeepsFocus()
         Using vApp As New TestApp()
             vApp.Post(Sub() vApp.Form.mnuSysTrayOptions.PerformClick())

@@ -71,6 +71,12 @@ Public Class VersionTests
             Threading.Thread.Sleep(2000)
         End Using
         Assert.Equal(1, mRequests)
+        ' A check exactly a month ago is due again.
+        SaveSetting(cProduct, "VersionCheck", "LastVersionCheck", Today.AddMonths(-1).ToString("yyyy-MM-dd"))
+        Using vApp As New TestApp()
+            Assert.Equal("Folder Monitor V1.0.0 is up to date.", TestApp.CloseMessageBox())
+        End Using
+        Assert.Equal(2, mRequests)
     End Sub
 
     <Fact>
