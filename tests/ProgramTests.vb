@@ -93,10 +93,8 @@ Public Class ProgramTests
                 TestApp.WaitUntil(Function() vMonitor.IsActive)
                 If vEndOfSession Then
                     vApp.Do(Sub() GetType(frmMain).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(vApp.Form, {Message.Create(vApp.Form.Handle, &H11, IntPtr.Zero, IntPtr.Zero)}))
-                    Assert.True(vApp.ExitApp())
-                Else
-                    Assert.True(vApp.ExitApp())
                 End If
+                Assert.True(vApp.ExitApp())
                 Assert.False(vMonitor.IsActive)
                 Assert.False(vApp.Form.iconNotify.Visible)
             End Using

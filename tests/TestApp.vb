@@ -71,10 +71,9 @@ Friend Class TestApp
         Return DirectCast(GetType(frmMain).GetField("mMonitoring", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Form), Monitoring)
     End Function
 
-    Public Function WaitForRows(ByVal ParamArray pRows() As String) As String()
+    Public Sub WaitForRows(ByVal ParamArray pRows() As String)
         WaitUntil(Function() Rows().SequenceEqual(pRows))
-        Return Rows()
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Exits through the tray menu; True when the message loop has ended.
