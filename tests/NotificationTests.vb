@@ -36,30 +36,63 @@ Public Class NotificationTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub Sound_ChosenSoundIsPlayed_MissingCustomSoundIsLogged()
-        ' tests/run points ALSA's default device at this file.
-        Dim vPlayed As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "sound.raw")
+    ' tests/run points ALSA's default device at this file.
+    Private Shared ReadOnly Played As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "sound.raw")
+
+    Private Shared Function NewWav() As String
         Dim vWav As String = Path.Combine(TestApp.NewFolder(), "custom.wav")
         Using vWriter As New BinaryWriter(File.Create(vWav))
             For Each vPart As Object In {"RIFF", 36 + 1600, "WAVEfmt ", 16, CShort(1), CShort(1), 8000, 16000, CShort(2), CShort(16), "data", 1600, New Byte(1599) {}}
                 If TypeOf vPart Is String Then vWriter.Write(CStr(vPart).ToCharArray()) Else vWriter.Write(vPart)
             Next
         End Using
+        Return vWav
+    End Function
+
+    <Fact>
+    Public Sub Sound_ChosenSoundIsPlayed_MissingCustomSoundIsLogged()
+        Dim vWav As String = NewWav()
         Dim vLogger As New RecordingLogger
         Dim vSettings As New Settings With {.CustomSound = vWav}
         Dim vSound As New SoundNotification(vSettings, vLogger)
-        For Each vType As Settings.SoundTypes In {Settings.SoundTypes.cNoSound, Settings.SoundTypes.cDefaultSystemSound, Settings.SoundTypes.cCustomSound}
+        For Each vType As Settings.SoundTypes In {Settings.SoundTypes.cNoSound, Settings.SoundTypes.cBeep, Settings.SoundTypes.cDefaultSystemSound, Settings.SoundTypes.cCustomSound}
             vSettings.SoundType = vType
-            File.Delete(vPlayed)
+            File.Delete(Played)
             vSound.DispayEvent(AnEvent)
             Threading.Thread.Sleep(1000)
-            Assert.Equal(vType <> Settings.SoundTypes.cNoSound, File.Exists(vPlayed))
+            Assert.Equal(vType <> Settings.SoundTypes.cNoSound, File.Exists(Played))
         Next
         Assert.Empty(vLogger.Lines)
         vSettings.CustomSound = vWav & ".missing"
         vSound.DispayEvent(AnEvent)
         Assert.Contains("SoundNotification.DispayEvent:", vLogger.Lines.Single())
+    End Sub
+
+    <Fact>
+    Public Sub OptionsTest_PlaysTheCustomSound_MissingOrNonWavFileIsShownAndTheProgramRuns()
+        Using vApp As New TestApp()
+            vApp.Post(Sub() vApp.Form.mnuSysTrayOptions.PerformClick())
+            Dim vOptions As frmOptions = TestApp.WaitForForm(Of frmOptions)()
+            Dim vNotWav As String = Path.Combine(TestApp.NewFolder(), "notes.txt")
+            File.WriteAllText(vNotWav, "not a sound")
+            For Each vPath As String In {NewWav(), vNotWav & ".missing", vNotWav}
+                File.Delete(Played)
+                vOptions.Invoke(Sub()
+                                    vOptions.rbtCustomSound.Checked = True
+                                    vOptions.txtCustomSound.Text = vPath
+                                End Sub)
+                vOptions.BeginInvoke(New Action(AddressOf vOptions.cmdTest.PerformClick))
+                If vPath.EndsWith(".wav") Then
+                    TestApp.WaitUntil(Function() File.Exists(Played))
+                Else
+                    Assert.StartsWith("ElraVan.FolderMonitor.frmOptions.cmdTest_Click: ", TestApp.CloseMessageBox())
+                End If
+            Next
+            Threading.Thread.Sleep(1000)
+            Assert.True(vApp.Running)
+            Assert.False(File.Exists(Played))
+            vOptions.Invoke(New Action(AddressOf vOptions.cmdCancel.PerformClick))
+        End Using
     End Sub
 
     <Fact>
