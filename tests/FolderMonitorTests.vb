@@ -53,6 +53,7 @@ Public Class FolderMonitorTests
             File.AppendAllText(Path.Combine(vFolder, "c.txt"), "3")
             File.Delete(Path.Combine(vFolder, "d.txt"))
             File.WriteAllText(Path.Combine(vFolder, "d.txt"), "1")
+            TestApp.WaitUntil(Function() File.Exists(vEvents) AndAlso File.ReadAllLines(vEvents).Contains("modified:d.txt::" & vFolder))
             File.Delete(Path.Combine(vFolder, "d.txt"))
             TestApp.WaitUntil(Function() File.Exists(vEvents) AndAlso File.ReadAllLines(vEvents).Length >= 2)
             Threading.Thread.Sleep(2000)
