@@ -91,7 +91,7 @@ Friend Class TestApp
 
     Public Sub Dispose() Implements IDisposable.Dispose
         ExitApp()
-        For Each vForm As Form In Application.OpenForms.Cast(Of Form).ToArray()
+        For Each vForm As Form In OpenForms()
             vForm.BeginInvoke(New Action(AddressOf vForm.Dispose))
         Next
     End Sub
@@ -104,10 +104,22 @@ Friend Class TestApp
         Loop
     End Sub
 
+    ''' <summary>
+    ''' The open forms, read again when the UI thread adds or removes one while they are read.
+    ''' </summary>
+    Public Shared Function OpenForms() As Form()
+        Do
+            Try
+                Return Application.OpenForms.Cast(Of Form)().ToArray()
+            Catch ex As InvalidOperationException
+            End Try
+        Loop
+    End Function
+
     Public Shared Function WaitForForm(Of T As Form)(Optional ByVal pTypeName As String = Nothing) As T
         Dim vForm As T = Nothing
         WaitUntil(Function()
-                      vForm = Application.OpenForms.Cast(Of Form)().OfType(Of T)().FirstOrDefault(Function(f) pTypeName Is Nothing OrElse f.GetType().Name = pTypeName)
+                      vForm = OpenForms().OfType(Of T)().FirstOrDefault(Function(f) pTypeName Is Nothing OrElse f.GetType().Name = pTypeName)
                       Return vForm IsNot Nothing
                   End Function)
         Return vForm
@@ -120,7 +132,7 @@ Friend Class TestApp
         Dim vBox As Form = WaitForForm(Of Form)("MessageBoxForm")
         Dim vText As String = CStr(vBox.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(vBox))
         vBox.Invoke(New Action(AddressOf vBox.Close))
-        WaitUntil(Function() Not Application.OpenForms.Cast(Of Form).Contains(vBox))
+        WaitUntil(Function() Not OpenForms().Contains(vBox))
         Return vText
     End Function
 
