@@ -240,9 +240,9 @@ Public Class MonitoringXMLRepository
 
       'write
       Dim lFilename As String = GetLocation()
-      Dim xtw As New Xml.XmlTextWriter(lFilename, Text.Encoding.UTF8)
-      lDoc.Save(xtw)
-      xtw.Close()
+      Using xtw As New Xml.XmlTextWriter(lFilename, Text.Encoding.UTF8)
+         lDoc.Save(xtw)
+      End Using
       lDoc.RemoveAll()
    End Sub
 

@@ -233,25 +233,26 @@ Friend Class Logger
         m_strPath &= "." & m_strLogExt
         m_dtLastLogDate = Now.Date
       End If
-      sw = System.IO.File.AppendText(m_strPath)
       ' Collection is 1-based.
       For intI = 1 To m_colLoggEntry.Count
         entry = CType(m_colLoggEntry(intI), LogEntry)
         If Not entry.Logged Then
-          ' Retries are counted before writing. An entry whose write failed stays in the queue
-          ' when the exception skips Clear, and is tried again next flush. On its fourth pass it
-          ' goes to the event log instead of the file.
+          ' Retries are counted before writing, and the file is opened at the first write, so a
+          ' file that cannot be opened counts as that entry's failed write. An entry whose write
+          ' failed stays in the queue when the exception skips Clear, and is tried again next
+          ' flush. On its fourth pass it goes to the event log instead of the file.
           entry.IncrementRetries()
           If entry.Retries > cRetriesPerEntry Then
             entry.Logged = True
             WriteToEventLog(String.Format("{0}.{1}: Unable to write '{2}' to '{3}'!", Me.GetType.FullName, System.Reflection.MethodBase.GetCurrentMethod.Name, entry.EntryText, m_strPath), EventLogEntryType.Error)
           Else
+            If sw Is Nothing Then sw = System.IO.File.AppendText(m_strPath)
             sw.WriteLine(entry.EntryText)
             entry.Logged = True
           End If
         End If
       Next
-      sw.Flush()
+      If sw IsNot Nothing Then sw.Flush()
       If m_colLoggEntry.Count >= cWarningNumberItems Then
         WriteToEventLog(String.Format("{0}.{1}: '{2}' entrys written to '{3}'!", Me.GetType.FullName, System.Reflection.MethodBase.GetCurrentMethod.Name, m_colLoggEntry.Count, m_strPath), EventLogEntryType.Information)
       End If
