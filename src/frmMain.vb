@@ -239,8 +239,8 @@ Public Class frmMain
     End Sub
 
     Private Sub mnuSysTrayAbout_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSysTrayAbout.Click
-        Dim vMainForm As New Common.frmAbout(Me)
-        vMainForm.ShowDialog()
+        Dim vAboutForm As New Common.frmAbout(Me)
+        vAboutForm.ShowDialog()
     End Sub
 
     Private Sub mnuSysTrayCheckForUpdatesEveryMonth_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuSysTrayCheckForUpdatesEveryMonth.Click
