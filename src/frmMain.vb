@@ -431,8 +431,6 @@ Public Class frmMain
                 Exit Sub
             End If
 
-            Dim vMonitorFormatter As New FolderMonitorFormatter
-
             ' InitListView clears the columns as well as the items, so the columns are recreated
             ' on each sync.
             InitListView(lvwMonitors)
