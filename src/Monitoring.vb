@@ -239,8 +239,7 @@ Public Class MonitoringXMLRepository
       Next
 
       'write
-      Dim lFilename As String = GetLocation()
-      Using xtw As New Xml.XmlTextWriter(lFilename, Text.Encoding.UTF8)
+      Using xtw As New Xml.XmlTextWriter(GetLocation(), Text.Encoding.UTF8)
          lDoc.Save(xtw)
       End Using
       lDoc.RemoveAll()
@@ -256,8 +255,7 @@ Public Class MonitoringXMLRepository
       If Not lDir.Exists Then
          lDir.Create()
       End If
-      Dim lFilename As String = String.Format("{0}\{1}", folder, cFile)
-      Return lFilename
+      Return String.Format("{0}\{1}", folder, cFile)
    End Function
 End Class
 

@@ -379,10 +379,7 @@ Public Class frmMain
             Return Nothing
         End If
 
-        Dim vItem As ListViewItem = lvwMonitors.SelectedItems(0)
-        Dim vMonitor As IMonitor = CType(vItem.Tag, IMonitor)
-
-        Return vMonitor
+        Return CType(lvwMonitors.SelectedItems(0).Tag, IMonitor)
     End Function
 
     Private Sub mnuMonitorsAddFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMonitorsAddFolder.Click

@@ -89,9 +89,8 @@ Public Class frmOptions
         ' checked.
         fd.CheckFileExists = True
         fd.Multiselect = False
-        If fd.ShowDialog() = Windows.Forms.DialogResult.[OK] Then
-            Dim strFileName As String = fd.FileName
-            Me.txtCustomSound.Text = strFileName
+        If fd.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            Me.txtCustomSound.Text = fd.FileName
         End If
     End Sub
 
