@@ -259,7 +259,6 @@ Friend Class Logger
       ' Cleared only after every entry is written or reported.
       m_colLoggEntry.Clear()
     End SyncLock
-    Exit Try
     Catch ex As Exception
       WriteToEventLog(String.Format("{0}.{1}: {2}", Me.GetType.FullName, System.Reflection.MethodBase.GetCurrentMethod.Name, ex.Message))
     Finally
