@@ -316,14 +316,14 @@ Friend Class Logger
 
   Friend Shared Function WriteToEventLog(ByVal p_strText As String, Optional ByVal EventLogType As System.Diagnostics.EventLogEntryType = EventLogEntryType.Error) As Boolean
     Try
-      Dim m_strEventLogSource As String
-      m_strEventLogSource = "Elravan"
+      Dim strEventLogSource As String
+      strEventLogSource = "Elravan"
       ' Creating an event source needs administrative rights. Any failure just returns False, so
       ' logging problems never throw to callers.
-      If Not EventLog.SourceExists(m_strEventLogSource) Then
-        EventLog.CreateEventSource(m_strEventLogSource, m_strEventLogSource)
+      If Not EventLog.SourceExists(strEventLogSource) Then
+        EventLog.CreateEventSource(strEventLogSource, strEventLogSource)
       End If
-      EventLog.WriteEntry(m_strEventLogSource, p_strText, EventLogType)
+      EventLog.WriteEntry(strEventLogSource, p_strText, EventLogType)
       Return True
     Catch ex As Exception
       Return False
